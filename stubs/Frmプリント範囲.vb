@@ -199,8 +199,7 @@ Namespace Frmプリント範囲
                     txtFrom.SetBounds(.mintPosX + 130, .mintPosY, intW, 22)
                     mlblカラ(int項目).SetBounds(.mintPosX + 130 + intW, .mintPosY + 2, 26, 20)
                     txtTo.SetBounds(.mintPosX + 130 + intW + 26, .mintPosY, intW, 22)
-                    txtFrom.MaxLength = intLen
-                    txtTo.MaxLength = intLen
+                    '桁数は入力で縛らず、範囲チェックで知らせる (長すぎる値も誤りとして見せるため)
                     txtFrom.TabIndex = .mintIndex * 2
                     txtTo.TabIndex = .mintIndex * 2 + 1
 
@@ -427,12 +426,18 @@ Namespace Frmプリント範囲
                 sub日付整形(CType(Me.ActiveControl, NnsTextBox.NnsTextBox))
             End If
             subエラーチェック(TryCast(Me.ActiveControl, NnsTextBox.NnsTextBox))
+            Dim ctlActive As Control = Me.ActiveControl
             mblnOut中 = True
             Try
                 RaiseEvent Frmプリント範囲_Out(intKey)
             Finally
                 mblnOut中 = False
             End Try
+            '呼出し元が開いた画面 (プレビュー・設定など) が閉じたあと、キー入力をこの画面へ戻す
+            If Not Me.IsDisposed AndAlso Me.Visible Then
+                Me.Activate()
+                If ctlActive IsNot Nothing AndAlso ctlActive.CanFocus Then ctlActive.Focus()
+            End If
         End Sub
 
         '==========================================================
