@@ -1037,7 +1037,7 @@ Public Class RptMT2162_Out
         Fields("URI_SNEBIK_2_NM").Value = gstrUri_Snebik_2_Nm
         Fields("URI_SNEBIK_3_NM").Value = gstrUri_Snebik_3_Nm
         Fields("URI_SNEBIK_4_NM").Value = gstrUri_Snebik_4_Nm
-        Fields("URI_SNEBIK_s_NM").Value = gstrUri_Snebik_S_Nm
+        Fields("URI_SNEBIK_S_NM").Value = gstrUri_Snebik_S_Nm
 
         Fields("TEN_1_NM").Value = gstrTen_1_Nm
         Fields("TEN_2_NM").Value = gstrTen_2_Nm

@@ -440,7 +440,7 @@ Partial Public Class mFrmMT2162
             'CntHP(ヘッダーコントロール) 初期表示
             .CntHP.mcntHP_Init()
             .CntHP.mcntHP_NAME(0) = gHeaderTitle
-            .CntHP.mcntHP_NAME(1) = gstrName
+            .CntHP.mcntHP_NAME(1) = gstrIni名称
             .CntHP.mcntHP_NAME(2) = gstrVER
             .CntHP.mcntHP_NAME(3) = "店舗番号:"
             ' "####0" prints 0 as "0" and 123 as "123", with no padding.
