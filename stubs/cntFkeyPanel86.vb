@@ -126,14 +126,15 @@ Namespace cntFkeyPanel86
             Me.Refresh()
         End Sub
 
-        Protected Overrides Sub OnResize(ByVal e As EventArgs)
-            MyBase.OnResize(e)
+        '親フォームの自動拡大縮小で子の位置が動かされたあとも、最後のレイアウトで並べ直す
+        Protected Overrides Sub OnLayout(ByVal e As LayoutEventArgs)
+            MyBase.OnLayout(e)
             subレイアウト()
         End Sub
 
         '上段: メッセージ行 (左 7 割) と進捗バー、下 2 段: 12 キーずつ (4 個ごとに隙間)
         Private Sub subレイアウト()
-            If mbtnKey(1) Is Nothing Then Exit Sub
+            If mbtnKey(C_キー数) Is Nothing Then Exit Sub   '作成途中は並べない
             Dim intW As Integer = Me.ClientSize.Width
             Dim intMsgW As Integer = CInt(intW * 0.7)
             mlblMsg.SetBounds(2, 2, intMsgW - 4, C_メッセージ高 - 2)

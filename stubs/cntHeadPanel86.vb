@@ -57,8 +57,9 @@ Namespace cntHaedPanel86
             Return If(mcntHP_NAME(i), "").Trim()
         End Function
 
-        Protected Overrides Sub OnResize(ByVal e As EventArgs)
-            MyBase.OnResize(e)
+        '親フォームの自動拡大縮小で子の位置が動かされたあとも、最後のレイアウトで並べ直す
+        Protected Overrides Sub OnLayout(ByVal e As LayoutEventArgs)
+            MyBase.OnLayout(e)
             subレイアウト()
         End Sub
 
