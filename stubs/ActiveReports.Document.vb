@@ -118,7 +118,11 @@ Namespace DataDynamics.ActiveReports.Document
                 mNext = Math.Max(0, PrinterSettings.FromPage - 1)
                 mLast = Math.Min(mLast, PrinterSettings.ToPage - 1)
             End If
-            If mNext > mLast Then e.Cancel = True
+            If mNext > mLast Then
+                e.Cancel = True
+            Else
+                DefaultPageSettings.Landscape = mDoc.Pages(mNext).Width > mDoc.Pages(mNext).Height
+            End If
         End Sub
 
         Protected Overrides Sub OnQueryPageSettings(ByVal e As QueryPageSettingsEventArgs)
@@ -131,14 +135,15 @@ Namespace DataDynamics.ActiveReports.Document
 
         Protected Overrides Sub OnPrintPage(ByVal e As PrintPageEventArgs)
             MyBase.OnPrintPage(e)
+            ' ポイント (1/72 インチ) 単位で描く (Mono の印刷 Graphics は Pixel や Display 単位だと文字の位置がずれる)
             Dim g As Graphics = e.Graphics
-            g.PageUnit = GraphicsUnit.Pixel
+            g.PageUnit = GraphicsUnit.Point
             Dim hx As Single = 0, hy As Single = 0
             If Not OriginAtMargins Then
-                hx = e.PageSettings.HardMarginX / 100.0F
-                hy = e.PageSettings.HardMarginY / 100.0F
+                hx = e.PageSettings.HardMarginX * 0.72F
+                hy = e.PageSettings.HardMarginY * 0.72F
             End If
-            PageRenderer.Draw(g, mDoc.Pages(mNext), -hx * g.DpiX, -hy * g.DpiY, g.DpiX)
+            PageRenderer.Draw(g, mDoc.Pages(mNext), -hx, -hy, 72)
             mNext += 1
             e.HasMorePages = mNext <= mLast
         End Sub
@@ -164,7 +169,7 @@ Namespace DataDynamics.ActiveReports.Document
             End Get
         End Property
 
-        ''' <summary>g.PageUnit は Pixel。(ox, oy) はページ左上の位置、upi は 1 インチのピクセル数</summary>
+        ''' <summary>(ox, oy) はページ左上の位置、upi は 1 インチあたりの g の単位数。文字の大きさも同じ単位 (World)</summary>
         Friend Sub Draw(ByVal g As Graphics, ByVal page As Page, ByVal ox As Single, ByVal oy As Single, ByVal upi As Single)
             g.TextRenderingHint = Drawing.Text.TextRenderingHint.AntiAlias
             Dim fonts As New Dictionary(Of String, Font)
@@ -183,7 +188,7 @@ Namespace DataDynamics.ActiveReports.Document
                         Dim key As String = it.FontSize & "/" & it.Bold
                         Dim f As Font = Nothing
                         If Not fonts.TryGetValue(key, f) Then
-                            f = New Font(Family, it.FontSize * upi / 72.0F, If(it.Bold, FontStyle.Bold, FontStyle.Regular), GraphicsUnit.Pixel)
+                            f = New Font(Family, it.FontSize * upi / 72.0F, If(it.Bold, FontStyle.Bold, FontStyle.Regular), GraphicsUnit.World)
                             fonts(key) = f
                         End If
                         Using sf As New StringFormat(StringFormatFlags.NoWrap Or StringFormatFlags.NoClip)
