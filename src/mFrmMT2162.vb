@@ -562,6 +562,8 @@ Partial Public Class mFrmMT2162
             ' ShowDialog blocks until the dialog closes. Me.Close then raises FormClosed, which
             ' saves settings and closes the connection.
             .ShowDialog()
+            ' Mono は使用不可 (Enabled = False) のフォームを Close しないので、閉じる前に使用可にする。
+            Me.Enabled = True
             Me.Close()
         End With
 
