@@ -1,0 +1,129 @@
+Imports System.IO
+Imports MT2162
+
+''' <summary>F8 ＣＳＶ: 期間の種類ごとの集計と、保存・該当なしの結果 (ジョブ 2, 8)</summary>
+<Collection("program")>
+Public Class CsvTests
+
+    ''' <summary>
+    ''' 本店 レジ１ の売上を日付ごとに桁の違う金額で入れる。合計を見れば、どの日が期間に入ったか分かる。
+    ''' 基準日 2025/01/15 (水): 週は月曜始まり、年度は4月始まり、締日は月末。
+    ''' </summary>
+    Private Shared Sub LoadSales()
+        WriteSettings()
+        Sql("DELETE FROM URTZT WHERE S_DATE < 20260101; DELETE FROM URTZM WHERE S_DATE < 20260101;" &
+            "UPDATE SYSTM SET HAJIME = 4, SIME = 0 WHERE KAISYA = 1;" &
+            "INSERT INTO URTZT (KAISYA, TENPO, REGNO, S_DATE, KUBN, DKUBN, DENP, DATA3) VALUES " &
+            "(1, 1, 1, 20250115, 1, 0, 900001, 1), (1, 1, 1, 20250113, 1, 0, 900002, 10)," &
+            "(1, 1, 1, 20250112, 1, 0, 900003, 100), (1, 1, 1, 20250131, 1, 0, 900004, 1000)," &
+            "(1, 1, 1, 20250210, 1, 0, 900005, 10000), (1, 1, 1, 20241110, 1, 0, 900006, 100000)," &
+            "(1, 1, 1, 20240331, 1, 0, 900007, 1000000), (1, 2, 1, 20250115, 1, 0, 900008, 5)")
+    End Sub
+
+    ''' <summary>ラジオ radio、日付 From/To で F8 を押し、保存したＣＳＶの行を返す。</summary>
+    Private Shared Function CsvOf(ByVal radio As Integer, ByVal dateFrom As String, Optional ByVal dateTo As String = Nothing) As String()
+        Dim file As String = Path.Combine(WorkDir, "csv" & radio & ".csv")
+        IO.File.Delete(file)
+        Run(Sub(dlg)
+                CType({Nothing, dlg.rbn2_1, dlg.rbn2_2, dlg.rbn2_3, dlg.rbn2_4, dlg.rbn2_5, dlg.rbn2_6}(radio), RadioButton).Checked = True
+                dlg.txt日付From.Text = dateFrom
+                If dateTo IsNot Nothing Then dlg.txt日付To.Text = dateTo
+                Answer(SaveAs(file))
+                Press(dlg, Keys.F8)
+            End Sub)
+        Return ReadCsv(file)
+    End Function
+
+    ''' <summary>店舗・レジの行の 純売上＿総売上 (回数, 金額)</summary>
+    Private Shared Function Sales(ByVal lines() As String, ByVal tenpo As String, ByVal regno As String) As String
+        Dim cols() As String = lines.First(Function(l) l.StartsWith(tenpo & ",") AndAlso l.Split(","c)(2) = regno).Split(","c)
+        Return cols(4) & "," & cols(5)
+    End Function
+
+    <Fact>
+    Public Sub Daily_WritesTitleNamesAndRowsPerRegisterStoreAndAll()
+        LoadSales()
+        Dim lines = CsvOf(1, "2025/01/15")
+        Assert.Equal("会計売上詳細表(日次)(MT2162)", lines(0))
+        Assert.StartsWith("店舗,店舗名称,ﾚｼﾞ番号,ﾚｼﾞ名称,純売上＿総売上＿回数,純売上＿総売上＿金額,", lines(1))
+        Assert.Contains("テンダー＿現金＿回数,テンダー＿現金＿金額,", lines(1))
+        Assert.StartsWith("1,本店,1,レジ１,1,1,", lines.First(Function(l) l.StartsWith("1,本店,1,")))
+        Assert.Equal("0,0", Sales(lines, "1", "2"))
+        Assert.StartsWith("1,本店,9999,店舗合計,1,1,", lines.First(Function(l) l.StartsWith("1,本店,9999,")))
+        Assert.StartsWith("2,駅前店,9999,店舗合計,1,5,", lines.First(Function(l) l.StartsWith("2,駅前店,9999,")))
+        Assert.StartsWith(",店舗合計,9999,全店合計,2,6,", lines.Last())
+        '保存したフォルダは F1 で設定ファイルに残る
+        Assert.Equal(WorkDir, ReadSettings().XmlCSV_WRITE_PATHLast)
+    End Sub
+
+    <Fact>
+    Public Sub Week_StartsOnTheSetWeekday()
+        LoadSales()
+        Dim lines = CsvOf(2, "2025/01/15")
+        Assert.Equal("会計売上詳細表(週)(MT2162)", lines(0))
+        Assert.Equal("2,11", Sales(lines, "1", "1"))
+    End Sub
+
+    <Fact>
+    Public Sub Month_RunsToTheClosingDay()
+        LoadSales()
+        Dim lines = CsvOf(3, "2025/01/15")
+        Assert.Equal("会計売上詳細表(月次)(MT2162)", lines(0))
+        Assert.Equal("4,1111", Sales(lines, "1", "1"))
+    End Sub
+
+    <Fact>
+    Public Sub Quarter_CountsFromTheFiscalYearStart()
+        LoadSales()
+        Dim lines = CsvOf(4, "2025/01/15")
+        Assert.Equal("会計売上詳細表(4半期)(MT2162)", lines(0))
+        Assert.Equal("5,11111", Sales(lines, "1", "1"))
+    End Sub
+
+    <Fact>
+    Public Sub Year_IsTheFiscalYearHoldingTheDate()
+        LoadSales()
+        Dim lines = CsvOf(5, "2025/01/15")
+        Assert.Equal("会計売上詳細表(年次)(MT2162)", lines(0))
+        Assert.Equal("6,111111", Sales(lines, "1", "1"))
+    End Sub
+
+    <Fact>
+    Public Sub Period_TakesFromAndTo()
+        LoadSales()
+        Dim lines = CsvOf(6, "2024/03/31", "2025/01/13")
+        Assert.Equal("会計売上詳細表(期間)(MT2162)", lines(0))
+        Assert.Equal("4,1100110", Sales(lines, "1", "1"))
+    End Sub
+
+    <Fact>
+    Public Sub NoData_ShowsMessage15()
+        LoadSales()
+        Dim messages As New List(Of String)
+        Run(Sub(dlg)
+                dlg.rbn2_1.Checked = True
+                dlg.txt日付From.Text = "2025/01/16"
+                Answer(CloseMessageBox(messages))
+                Press(dlg, Keys.F8)
+            End Sub)
+        Assert.Equal({"該当データがありません。"}, messages)
+    End Sub
+
+    <Fact>
+    Public Sub SaveCancelled_ShowsMessage21_FolderMissing_ShowsMessage22()
+        LoadSales()
+        Dim shown As New List(Of String)
+        Run(Sub(dlg)
+                dlg.rbn2_1.Checked = True
+                dlg.txt日付From.Text = "2025/01/15"
+                Answer(SaveAs(Nothing))
+                Press(dlg, Keys.F8)
+                shown.Add(dlg.CntFP.mcntFPstrMsg)
+                Answer(SaveAs("/nonexistent-mt2162/x.csv"))
+                Press(dlg, Keys.F8)
+                shown.Add(dlg.CntFP.mcntFPstrMsg)
+            End Sub)
+        Assert.Equal({"処理を中止しました。", "指定されたフォルダがありません。"}, shown)
+    End Sub
+
+End Class
