@@ -9,15 +9,17 @@ Public Class CsvTests
     ''' 本店 レジ１ の売上を日付ごとに桁の違う金額で入れる。合計を見れば、どの日が期間に入ったか分かる。
     ''' 基準日 2025/01/15 (水): 週は月曜始まり、年度は4月始まり、締日は月末。
     ''' </summary>
-    Private Shared Sub LoadSales()
-        WriteSettings()
+    Private Shared Sub LoadSales(Optional ByVal closingDay As Integer = 0, Optional ByVal weekStart As String = "1")
+        WriteSettings(weekStart:=weekStart)
         Sql("DELETE FROM URTZT WHERE S_DATE < 20260101; DELETE FROM URTZM WHERE S_DATE < 20260101;" &
-            "UPDATE SYSTM SET HAJIME = 4, SIME = 0 WHERE KAISYA = 1;" &
+            "UPDATE SYSTM SET HAJIME = 4, SIME = " & closingDay & " WHERE KAISYA = 1;" &
+            "UPDATE SNAME SET VALUE1 = 1 WHERE KAISYA = 1 AND MAIN = 999 AND SUB IN (47, 232);" &
             "INSERT INTO URTZT (KAISYA, TENPO, REGNO, S_DATE, KUBN, DKUBN, DENP, DATA3) VALUES " &
             "(1, 1, 1, 20250115, 1, 0, 900001, 1), (1, 1, 1, 20250113, 1, 0, 900002, 10)," &
             "(1, 1, 1, 20250112, 1, 0, 900003, 100), (1, 1, 1, 20250131, 1, 0, 900004, 1000)," &
             "(1, 1, 1, 20250210, 1, 0, 900005, 10000), (1, 1, 1, 20241110, 1, 0, 900006, 100000)," &
-            "(1, 1, 1, 20240331, 1, 0, 900007, 1000000), (1, 2, 1, 20250115, 1, 0, 900008, 5)")
+            "(1, 1, 1, 20240331, 1, 0, 900007, 1000000), (1, 1, 1, 20241225, 1, 0, 900009, 10000000)," &
+            "(1, 2, 1, 20250115, 1, 0, 900008, 5)")
     End Sub
 
     ''' <summary>ラジオ radio、日付 From/To で F8 を押し、保存したＣＳＶの行を返す。</summary>
@@ -47,6 +49,9 @@ Public Class CsvTests
         Assert.Equal("会計売上詳細表(日次)(MT2162)", lines(0))
         Assert.StartsWith("店舗,店舗名称,ﾚｼﾞ番号,ﾚｼﾞ名称,純売上＿総売上＿回数,純売上＿総売上＿金額,", lines(1))
         Assert.Contains("テンダー＿現金＿回数,テンダー＿現金＿金額,", lines(1))
+        'その他名称 999/232 と 999/47 が 1: 売掛入金と中止・取消の列が付く
+        Assert.Contains(",在高＿売掛入金＿金額,", lines(1))
+        Assert.EndsWith(",取消(返品)_回数,取消(返品)_金額,", lines(1))
         Assert.StartsWith("1,本店,1,レジ１,1,1,", lines.First(Function(l) l.StartsWith("1,本店,1,")))
         Assert.Equal("0,0", Sales(lines, "1", "2"))
         Assert.StartsWith("1,本店,9999,店舗合計,1,1,", lines.First(Function(l) l.StartsWith("1,本店,9999,")))
@@ -62,6 +67,39 @@ Public Class CsvTests
         Dim lines = CsvOf(2, "2025/01/15")
         Assert.Equal("会計売上詳細表(週)(MT2162)", lines(0))
         Assert.Equal("2,11", Sales(lines, "1", "1"))
+    End Sub
+
+    <Fact>
+    Public Sub Week_OnSundayStart_TakesTheSunday()
+        LoadSales(weekStart:="0")
+        Assert.Equal("3,111", Sales(CsvOf(2, "2025/01/15"), "1", "1"))
+    End Sub
+
+    <Fact>
+    Public Sub Month_WithClosingDay20_RunsFromThe21st()
+        LoadSales(closingDay:=20)
+        Assert.Equal("4,10000111", Sales(CsvOf(3, "2025/01/15"), "1", "1"))
+    End Sub
+
+    <Theory>
+    <InlineData(True, False, False, "1-1,1-2,2-1")>
+    <InlineData(False, True, False, "1-9999,2-9999")>
+    <InlineData(False, False, True, "-9999")>
+    Public Sub PrintRangeTicks_ChooseRegisterStoreAndAllRows(ByVal perRegister As Boolean, ByVal perStore As Boolean, ByVal all As Boolean, ByVal expected As String)
+        LoadSales()
+        Dim file As String = Path.Combine(WorkDir, "ticks.csv")
+        IO.File.Delete(file)
+        Run(Sub(dlg)
+                dlg.rbn2_1.Checked = True
+                dlg.txt日付From.Text = "2025/01/15"
+                dlg.chk1_1.Checked = perRegister
+                dlg.chk1_2.Checked = perStore
+                dlg.chk1_3.Checked = all
+                Answer(SaveAs(file))
+                Press(dlg, Keys.F8)
+            End Sub)
+        Dim rowKeys = ReadCsv(file).Skip(2).Select(Function(l) l.Split(","c)(0) & "-" & l.Split(","c)(2))
+        Assert.Equal(expected, String.Join(",", rowKeys))
     End Sub
 
     <Fact>
@@ -85,7 +123,7 @@ Public Class CsvTests
         LoadSales()
         Dim lines = CsvOf(5, "2025/01/15")
         Assert.Equal("会計売上詳細表(年次)(MT2162)", lines(0))
-        Assert.Equal("6,111111", Sales(lines, "1", "1"))
+        Assert.Equal("7,10111111", Sales(lines, "1", "1"))
     End Sub
 
     <Fact>
@@ -93,7 +131,7 @@ Public Class CsvTests
         LoadSales()
         Dim lines = CsvOf(6, "2024/03/31", "2025/01/13")
         Assert.Equal("会計売上詳細表(期間)(MT2162)", lines(0))
-        Assert.Equal("4,1100110", Sales(lines, "1", "1"))
+        Assert.Equal("5,11100110", Sales(lines, "1", "1"))
     End Sub
 
     <Fact>

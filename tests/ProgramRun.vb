@@ -17,14 +17,14 @@ Friend Module ProgramRun
     Private ReadOnly Sjis As Encoding = Encoding.GetEncoding("Shift_JIS")
 
     ''' <summary>テスト用の初期設定ファイルを INI\初期設定.xml に書く。</summary>
-    Friend Sub WriteSettings(Optional ByVal password As String = "1357", Optional ByVal printer As String = "", Optional ByVal staff As String = "00042")
+    Friend Sub WriteSettings(Optional ByVal password As String = "1357", Optional ByVal printer As String = "", Optional ByVal staff As String = "00042", Optional ByVal weekStart As String = "1")
         Directory.CreateDirectory(WorkDir)
         Dim ini As New cls共通処理.Xml初期設定Data With {
             .Xml会社 = "1", .Xml店舗 = "1", .Xml名称 = "テスト店", .Xml端末 = "7", .Xml担当者 = staff,
             .Xmlオラクル = ConnStr, .XmlCSV_WRITE_PATH = WorkDir, .XmlCSV_WRITE_PATHLast = WorkDir,
             .XmlCSV_WRITE_Last = "1", .XmlPDF_PATH = WorkDir, .XmlLOG_PATH = WorkDir,
             .XmlSuperPassWord = password, .Xml処理店舗 = "99999", .Xmlプリンター = printer,
-            .Xml週開始曜日 = "1", .XmlTotalPage = "1"}
+            .Xml週開始曜日 = weekStart, .XmlTotalPage = "1"}
         Dim serializer As New Xml.Serialization.XmlSerializer(GetType(cls共通処理.Xml初期設定Data))
         Using sw As New StreamWriter(Path.Combine(AplPath, "INI", "初期設定.xml"), False, Sjis)
             serializer.Serialize(sw, ini)
@@ -92,7 +92,7 @@ Friend Module ProgramRun
     End Sub
 
     ''' <summary>キーを押す (画面の KeyDown 処理を通す)。</summary>
-    Friend Sub Press(ByVal frm As Form, ByVal key As Keys)
+    Friend Sub Press(ByVal frm As Control, ByVal key As Keys)
         GetType(Control).GetMethod("OnKeyDown", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(frm, {New KeyEventArgs(key)})
     End Sub
 

@@ -1,0 +1,148 @@
+Imports System.Diagnostics
+Imports System.IO
+Imports MT2162
+Imports DataDynamics.ActiveReports
+
+''' <summary>F5 プレビュー、F6 即印字、F7 ＰＤＦ (ジョブ 3, 4, 5)</summary>
+<Collection("program")>
+Public Class ReportTests
+
+    ''' <summary>2025/01/20 の売上: 本店 レジ１ 2件 (1,234 円と 4,321 円)、駅前店 レジ１ 1件。取消・中止は cancel で切替。</summary>
+    Private Shared Sub LoadSales(Optional ByVal printer As String = "", Optional ByVal cancel As Integer = 0)
+        WriteSettings(printer:=printer)
+        Sql("DELETE FROM URTZT WHERE S_DATE < 20260101; DELETE FROM URTZM WHERE S_DATE < 20260101;" &
+            "UPDATE SNAME SET VALUE1 = " & cancel & " WHERE KAISYA = 1 AND MAIN = 999 AND SUB = 47;" &
+            "INSERT INTO URTZT (KAISYA, TENPO, REGNO, S_DATE, KUBN, DKUBN, DENP, DATA3) VALUES " &
+            "(1, 1, 1, 20250120, 1, 0, 910001, 1234), (1, 1, 1, 20250120, 1, 0, 910002, 4321), (1, 2, 1, 20250120, 1, 0, 910003, 700)")
+    End Sub
+
+    Private Shared Sub Daily(ByVal dlg As Frmプリント範囲.Frmプリント範囲)
+        dlg.rbn2_1.Checked = True
+        dlg.txt日付From.Text = "2025/01/20"
+    End Sub
+
+    Private Shared Function PageText(ByVal page As Document.Page) As String
+        Return String.Join("|", page.Items.Select(Function(i) i.Text))
+    End Function
+
+    Private Shared Function PdfText(ByVal file As String) As String
+        Dim p = Process.Start(New ProcessStartInfo("pdftotext", "-layout """ & file & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Dim text As String = p.StandardOutput.ReadToEnd()
+        p.WaitForExit()
+        Return text
+    End Function
+
+    Private Shared Function PdfPages(ByVal file As String) As Integer
+        Return Text.RegularExpressions.Regex.Matches(PdfText(file), vbFormFeed).Count
+    End Function
+
+    <Fact>
+    Public Sub F5_PreviewShowsOnePagePerRow_F1Closes()
+        LoadSales(cancel:=0)
+        Dim pages As List(Of String) = Nothing
+        Dim closed As Boolean
+        Run(Sub(dlg)
+                Daily(dlg)
+                Answer(Function(f)
+                           Dim viewer = AllControls(f).OfType(Of Viewer.Viewer)().FirstOrDefault()
+                           If viewer Is Nothing OrElse viewer.Document Is Nothing OrElse viewer.Document.Pages.Count = 0 Then Return False
+                           pages = viewer.Document.Pages.Cast(Of Document.Page)().Select(AddressOf PageText).ToList()
+                           Press(viewer, Keys.F1)
+                           closed = Not f.Visible
+                           Return True
+                       End Function)
+                Press(dlg, Keys.F5)
+            End Sub)
+        '本店 レジ１・レジ２・店舗合計、駅前店 レジ１・店舗合計、全店
+        Assert.Equal(6, pages.Count)
+        Assert.Contains("会 計 売 上 詳 細 表（日次）", pages(0))
+        Assert.Contains("本店", pages(0))
+        Assert.Contains("5,555", pages(0))
+        Assert.Contains("6,255", pages(5))
+        Assert.DoesNotContain("中止(売上)", pages(0))
+        Assert.True(closed)
+    End Sub
+
+    <Fact>
+    Public Sub F5_CancelVoidBlockShownWhenSwitchedOn()
+        LoadSales(cancel:=1)
+        Dim first As String = Nothing
+        Run(Sub(dlg)
+                Daily(dlg)
+                Answer(Function(f)
+                           Dim viewer = AllControls(f).OfType(Of Viewer.Viewer)().FirstOrDefault()
+                           If viewer Is Nothing OrElse viewer.Document Is Nothing OrElse viewer.Document.Pages.Count = 0 Then Return False
+                           first = PageText(viewer.Document.Pages(0))
+                           Press(viewer, Keys.F1)
+                           Return True
+                       End Function)
+                Press(dlg, Keys.F5)
+            End Sub)
+        Assert.Contains("中止(売上)", first)
+    End Sub
+
+    <Fact>
+    Public Sub F7_WritesPdfToTheChosenFile()
+        LoadSales()
+        Dim file As String = Path.Combine(WorkDir, "report.PDF")
+        IO.File.Delete(file)
+        Run(Sub(dlg)
+                Daily(dlg)
+                Answer(SaveAs(file))
+                Press(dlg, Keys.F7)
+            End Sub)
+        Dim text As String = PdfText(file)
+        Assert.Contains("会 計 売 上 詳 細 表（日次）", text)
+        Assert.Contains("5,555", text)
+        Assert.Equal(6, PdfPages(file))
+    End Sub
+
+    <Fact>
+    Public Sub F6_PrintsToTheNamedQueueWithoutDialog()
+        LoadSales(printer:="PDF")
+        Dim outDir As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
+        Dim before As New HashSet(Of String)(If(Directory.Exists(outDir), Directory.GetFiles(outDir), {}))
+        Dim dialogs As New List(Of String)
+        Run(Sub(dlg)
+                Daily(dlg)
+                Answer(Function(f)
+                           dialogs.Add(f.GetType().Name)
+                           f.Close()
+                           Return True
+                       End Function)
+                Press(dlg, Keys.F6)
+            End Sub)
+        Assert.Empty(dialogs)
+        Dim printed As String = Nothing
+        For i As Integer = 1 To 60
+            printed = Directory.GetFiles(outDir).FirstOrDefault(Function(f) Not before.Contains(f))
+            If printed IsNot Nothing AndAlso New FileInfo(printed).Length > 0 Then Exit For
+            Threading.Thread.Sleep(500)
+        Next
+        Threading.Thread.Sleep(1000)
+        Assert.NotNull(printed)
+        Assert.Equal(6, PdfPages(printed))
+    End Sub
+
+    <Theory>
+    <InlineData("")>
+    <InlineData("NON")>
+    <InlineData("NO-SUCH-PRINTER")>
+    Public Sub F6_WithoutAnInstalledPrinterName_OpensPrintDialog(ByVal printer As String)
+        LoadSales(printer:=printer)
+        Dim dialogs As New List(Of String)
+        Run(Sub(dlg)
+                Daily(dlg)
+                Answer(Function(f)
+                           Dim cancel = AllControls(f).OfType(Of Button)().FirstOrDefault(Function(b) b.Text.Contains("Cancel"))
+                           If cancel Is Nothing Then Return False
+                           dialogs.Add(f.Text)
+                           cancel.PerformClick()
+                           Return True
+                       End Function)
+                Press(dlg, Keys.F6)
+            End Sub)
+        Assert.Single(dialogs)
+    End Sub
+
+End Class
