@@ -36,11 +36,10 @@ Public Class ReportTests
         Return Text.RegularExpressions.Regex.Matches(PdfText(file), vbFormFeed).Count
     End Function
 
-    <Fact>
-    Public Sub F5_PreviewShowsOnePagePerRow_F1Closes()
-        LoadSales(cancel:=0)
+    ''' <summary>F5 でプレビューを開き、各ページの文字を取ってから F1 で閉じる。閉じたかどうかも返す。</summary>
+    Private Shared Function Preview(ByRef closed As Boolean) As List(Of String)
         Dim pages As List(Of String) = Nothing
-        Dim closed As Boolean
+        Dim wasClosed As Boolean
         Run(Sub(dlg)
                 Daily(dlg)
                 Answer(Function(f)
@@ -48,11 +47,20 @@ Public Class ReportTests
                            If viewer Is Nothing OrElse viewer.Document Is Nothing OrElse viewer.Document.Pages.Count = 0 Then Return False
                            pages = viewer.Document.Pages.Cast(Of Document.Page)().Select(AddressOf PageText).ToList()
                            Press(viewer, Keys.F1)
-                           closed = Not f.Visible
+                           wasClosed = Not f.Visible
                            Return True
                        End Function)
                 Press(dlg, Keys.F5)
             End Sub)
+        closed = wasClosed
+        Return pages
+    End Function
+
+    <Fact>
+    Public Sub F5_PreviewShowsOnePagePerRow_F1Closes()
+        LoadSales(cancel:=0)
+        Dim closed As Boolean
+        Dim pages = Preview(closed)
         '本店 レジ１・レジ２・店舗合計、駅前店 レジ１・店舗合計、全店
         Assert.Equal(6, pages.Count)
         Assert.Contains("会 計 売 上 詳 細 表（日次）", pages(0))
@@ -66,19 +74,7 @@ Public Class ReportTests
     <Fact>
     Public Sub F5_CancelVoidBlockShownWhenSwitchedOn()
         LoadSales(cancel:=1)
-        Dim first As String = Nothing
-        Run(Sub(dlg)
-                Daily(dlg)
-                Answer(Function(f)
-                           Dim viewer = AllControls(f).OfType(Of Viewer.Viewer)().FirstOrDefault()
-                           If viewer Is Nothing OrElse viewer.Document Is Nothing OrElse viewer.Document.Pages.Count = 0 Then Return False
-                           first = PageText(viewer.Document.Pages(0))
-                           Press(viewer, Keys.F1)
-                           Return True
-                       End Function)
-                Press(dlg, Keys.F5)
-            End Sub)
-        Assert.Contains("中止(売上)", first)
+        Assert.Contains("中止(売上)", Preview(False)(0))
     End Sub
 
     <Fact>
