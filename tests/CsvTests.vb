@@ -22,14 +22,19 @@ Public Class CsvTests
             "(1, 2, 1, 20250115, 1, 0, 900008, 5)")
     End Sub
 
-    ''' <summary>ラジオ radio、日付 From/To で F8 を押し、保存したＣＳＶの行を返す。</summary>
-    Private Shared Function CsvOf(ByVal radio As Integer, ByVal dateFrom As String, Optional ByVal dateTo As String = Nothing) As String()
+    ''' <summary>ラジオ radio、日付 From/To (と、あればプリント店舗の3つのチェック) で F8 を押し、保存したＣＳＶの行を返す。</summary>
+    Private Shared Function CsvOf(ByVal radio As Integer, ByVal dateFrom As String, Optional ByVal dateTo As String = Nothing, Optional ByVal ticks() As Boolean = Nothing) As String()
         Dim file As String = Path.Combine(WorkDir, "csv" & radio & ".csv")
         IO.File.Delete(file)
         Run(Sub(dlg)
                 CType({Nothing, dlg.rbn2_1, dlg.rbn2_2, dlg.rbn2_3, dlg.rbn2_4, dlg.rbn2_5, dlg.rbn2_6}(radio), RadioButton).Checked = True
                 dlg.txt日付From.Text = dateFrom
                 If dateTo IsNot Nothing Then dlg.txt日付To.Text = dateTo
+                If ticks IsNot Nothing Then
+                    dlg.chk1_1.Checked = ticks(0)
+                    dlg.chk1_2.Checked = ticks(1)
+                    dlg.chk1_3.Checked = ticks(2)
+                End If
                 Answer(SaveAs(file))
                 Press(dlg, Keys.F8)
             End Sub)
@@ -87,18 +92,7 @@ Public Class CsvTests
     <InlineData(False, False, True, "-9999")>
     Public Sub PrintRangeTicks_ChooseRegisterStoreAndAllRows(ByVal perRegister As Boolean, ByVal perStore As Boolean, ByVal all As Boolean, ByVal expected As String)
         LoadSales()
-        Dim file As String = Path.Combine(WorkDir, "ticks.csv")
-        IO.File.Delete(file)
-        Run(Sub(dlg)
-                dlg.rbn2_1.Checked = True
-                dlg.txt日付From.Text = "2025/01/15"
-                dlg.chk1_1.Checked = perRegister
-                dlg.chk1_2.Checked = perStore
-                dlg.chk1_3.Checked = all
-                Answer(SaveAs(file))
-                Press(dlg, Keys.F8)
-            End Sub)
-        Dim rowKeys = ReadCsv(file).Skip(2).Select(Function(l) l.Split(","c)(0) & "-" & l.Split(","c)(2))
+        Dim rowKeys = CsvOf(1, "2025/01/15", ticks:={perRegister, perStore, all}).Skip(2).Select(Function(l) l.Split(","c)(0) & "-" & l.Split(","c)(2))
         Assert.Equal(expected, String.Join(",", rowKeys))
     End Sub
 
