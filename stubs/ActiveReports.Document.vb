@@ -120,16 +120,10 @@ Namespace DataDynamics.ActiveReports.Document
             End If
             If mNext > mLast Then
                 e.Cancel = True
-            Else
-                DefaultPageSettings.Landscape = mDoc.Pages(mNext).Width > mDoc.Pages(mNext).Height
-            End If
-        End Sub
-
-        Protected Overrides Sub OnQueryPageSettings(ByVal e As QueryPageSettingsEventArgs)
-            MyBase.OnQueryPageSettings(e)
-            If mNext < mDoc.Pages.Count Then
+            ElseIf mDoc.Pages(mNext).Width > mDoc.Pages(mNext).Height Then
+                '横長の帳票は Landscape でなく横長の用紙で渡す (Mono の CUPS 印刷は 2 ページ目から縦向きに回して右を切る)
                 Dim p As Page = mDoc.Pages(mNext)
-                e.PageSettings.Landscape = p.Width > p.Height
+                DefaultPageSettings.PaperSize = New PaperSize("A4", CInt(p.Width * 100), CInt(p.Height * 100))
             End If
         End Sub
 

@@ -36,6 +36,16 @@ Public Class ReportTests
         Return Text.RegularExpressions.Regex.Matches(PdfText(file), vbFormFeed).Count
     End Function
 
+    ''' <summary>各ページが見た目で横長か (pdfinfo の大きさを rot だけ回して 幅 &gt; 高さ)</summary>
+    Private Shared Function PdfPagesLandscape(ByVal file As String) As List(Of Boolean)
+        Dim p = Process.Start(New ProcessStartInfo("pdfinfo", "-f 1 -l 999 """ & file & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Dim info As String = p.StandardOutput.ReadToEnd()
+        p.WaitForExit()
+        Dim rots = Text.RegularExpressions.Regex.Matches(info, "Page +\d+ rot: +(\d+)")
+        Return Text.RegularExpressions.Regex.Matches(info, "Page +\d+ size: +([\d.]+) x ([\d.]+)").Cast(Of Text.RegularExpressions.Match)().
+            Select(Function(m, i) (Val(m.Groups(1).Value) > Val(m.Groups(2).Value)) Xor (CInt(rots(i).Groups(1).Value) Mod 180 = 90)).ToList()
+    End Function
+
     ''' <summary>F5 でプレビューを開き、各ページの文字を取ってから F1 で閉じる。閉じたかどうかも返す。</summary>
     Private Shared Function Preview(ByRef closed As Boolean) As List(Of String)
         Dim pages As List(Of String) = Nothing
@@ -118,6 +128,7 @@ Public Class ReportTests
         Threading.Thread.Sleep(1000)
         Assert.NotNull(printed)
         Assert.Equal(6, PdfPages(printed))
+        Assert.Equal(Enumerable.Repeat(True, 6), PdfPagesLandscape(printed))
     End Sub
 
     <Theory>
