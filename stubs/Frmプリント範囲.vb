@@ -174,6 +174,15 @@ Namespace Frmプリント範囲
             subTo欄表示()
         End Sub
 
+        '閉じるとき、この画面を持ち主にした画面 (Mono の MsgBox など) を離す
+        '(終了後にそれらが片付けられると、この画面を並べ直して GDI+ の例外で落ちるため)
+        Protected Overrides Sub OnFormClosed(ByVal e As FormClosedEventArgs)
+            For Each frm As Form In Me.OwnedForms
+                frm.Owner = Nothing
+            Next
+            MyBase.OnFormClosed(e)
+        End Sub
+
         'mintFlag = 1 の項目 (店舗・年月・日付・レジ) の見出しと From/To 欄を置く
         Private Sub sub入力欄組立()
             For Each int項目 As Integer In mint表示項目
