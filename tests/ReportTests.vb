@@ -25,11 +25,16 @@ Public Class ReportTests
         Return String.Join("|", page.Items.Select(Function(i) i.Text))
     End Function
 
-    Private Shared Function PdfText(ByVal file As String) As String
-        Dim p = Process.Start(New ProcessStartInfo("pdftotext", "-layout """ & file & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+    ''' <summary>poppler の道具 tool を引数 args で動かし、その出力を返す</summary>
+    Private Shared Function PdfTool(ByVal tool As String, ByVal args As String) As String
+        Dim p = Process.Start(New ProcessStartInfo(tool, args) With {.UseShellExecute = False, .RedirectStandardOutput = True})
         Dim text As String = p.StandardOutput.ReadToEnd()
         p.WaitForExit()
         Return text
+    End Function
+
+    Private Shared Function PdfText(ByVal file As String) As String
+        Return PdfTool("pdftotext", "-layout """ & file & """ -")
     End Function
 
     Private Shared Function PdfPages(ByVal file As String) As Integer
@@ -38,9 +43,7 @@ Public Class ReportTests
 
     ''' <summary>各ページが見た目で横長か (pdfinfo の大きさを rot だけ回して 幅 &gt; 高さ)</summary>
     Private Shared Function PdfPagesLandscape(ByVal file As String) As List(Of Boolean)
-        Dim p = Process.Start(New ProcessStartInfo("pdfinfo", "-f 1 -l 999 """ & file & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
-        Dim info As String = p.StandardOutput.ReadToEnd()
-        p.WaitForExit()
+        Dim info As String = PdfTool("pdfinfo", "-f 1 -l 999 """ & file & """")
         Dim rots = Text.RegularExpressions.Regex.Matches(info, "Page +\d+ rot: +(\d+)")
         Return Text.RegularExpressions.Regex.Matches(info, "Page +\d+ size: +([\d.]+) x ([\d.]+)").Cast(Of Text.RegularExpressions.Match)().
             Select(Function(m, i) (Val(m.Groups(1).Value) > Val(m.Groups(2).Value)) Xor (CInt(rots(i).Groups(1).Value) Mod 180 = 90)).ToList()
