@@ -372,11 +372,13 @@ Partial Public Class mFrmMT2162
 
         Catch exp As Exception
             'DBアクセスエラー
-            gobjCommDB.psbログ出力ERR("," & gstrPGMID, mstrSQL, Nothing)
-            ' On a database error the error is logged with the SQL text, the row count is reset to
-            ' 0 and -1 is returned.
+            gobjCommDB.psbログ出力ERR("," & gstrPGMID, mstrSQL, exp)
+            ' On a database error the error is logged with the SQL text and the exception, the
+            ' reader is closed, the row count is reset to 0 and the error is thrown on, so the run
+            ' stops instead of going on with an empty or partial table.
+            If drw IsNot Nothing Then drw.Close()
             mintRowCo = 0
-            Return -1
+            Throw
         End Try
         drw.Close()
 

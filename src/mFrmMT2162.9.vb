@@ -142,7 +142,7 @@ Partial Public Class mFrmMT2162
                     rowFind("VAT_T_TAXABLE_URI") = CDec(rowFind("VAT_T_TAXABLE_URI")) + .decVat_T_Taxable_Uri
                     rowFind("VAT_T_TAXABLE_TAX") = CDec(rowFind("VAT_T_TAXABLE_TAX")) + .decVat_T_Taxable_Tax
                     rowFind("VAT_T_TAXABLE_URIS") = CDec(rowFind("VAT_T_TAXABLE_URIS")) + .decVat_T_Taxable_Uris
-                    rowFind("VAT_N_TAXABLE_URI") = CDec(rowFind("VAT_N_TAXABLE_URI")) + .decVat_N_Taxable_Uris
+                    rowFind("VAT_N_TAXABLE_URI") = CDec(rowFind("VAT_N_TAXABLE_URI")) + .decVat_N_Taxable_Uri
                     rowFind("VAT_N_TAXABLE_TAX") = CDec(rowFind("VAT_N_TAXABLE_TAX")) + .decVat_N_Taxable_Tax
                     rowFind("VAT_N_TAXABLE_URIS") = CDec(rowFind("VAT_N_TAXABLE_URIS")) + .decVat_N_Taxable_Uris
                 ' Types 60 and 61 add the same figures into the shared PDC_URI, PDC_KOSU and

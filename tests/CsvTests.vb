@@ -142,6 +142,25 @@ Public Class CsvTests
     End Sub
 
     <Fact>
+    Public Sub DatabaseError_StopsTheRunWithTheErrorAndLogsIt()
+        LoadSales()
+        Dim failure As Exception = Nothing
+        Sql("RENAME TABLE URTZM TO URTZM_X")
+        Try
+            Run(Sub(dlg)
+                    dlg.rbn2_1.Checked = True
+                    dlg.txt日付From.Text = "2025/01/15"
+                    failure = Record.Exception(Sub() Press(dlg, Keys.F8))
+                End Sub)
+        Finally
+            Sql("RENAME TABLE URTZM_X TO URTZM")
+        End Try
+        Assert.Equal("Table 'mt2162.URTZM' doesn't exist", failure.GetBaseException().Message)
+        Dim log As String = IO.File.ReadAllLines(Path.Combine(WorkDir, Format(Now, "yyyyMMdd") & ".log"), Text.Encoding.GetEncoding("Shift_JIS")).Last()
+        Assert.EndsWith(",Table 'mt2162.URTZM' doesn't exist", log)
+    End Sub
+
+    <Fact>
     Public Sub SaveCancelled_ShowsMessage21_FolderMissing_ShowsMessage22()
         LoadSales()
         Dim shown As New List(Of String)
