@@ -156,7 +156,7 @@ Public Class CsvTests
             Sql("RENAME TABLE URTZM_X TO URTZM")
         End Try
         Assert.Equal("Table 'mt2162.URTZM' doesn't exist", failure.GetBaseException().Message)
-        Dim log As String = IO.File.ReadAllLines(Path.Combine(WorkDir, Format(Now, "yyyyMMdd") & ".log"), Text.Encoding.GetEncoding("Shift_JIS")).Last()
+        Dim log As String = ReadCsv(Path.Combine(WorkDir, Format(Now, "yyyyMMdd") & ".log")).Last()
         Assert.EndsWith(",Table 'mt2162.URTZM' doesn't exist", log)
     End Sub
 
