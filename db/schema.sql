@@ -1,6 +1,6 @@
 -- MT2162 会計売上詳細表: the tables its jobs read (MariaDB, sessions in sql_mode=ORACLE).
 
--- レジ売上集計 (明細): read by the main query (mFrmMT2162.5.vb)
+-- レジ売上集計 (明細): read by the main query (mFrmMT2162.売上SQL.vb)
 CREATE TABLE URTZT (
     KAISYA  INT            NOT NULL,
     TENPO   INT            NOT NULL,
@@ -24,7 +24,7 @@ CREATE TABLE URTZT (
     KEY (KAISYA, TENPO, REGNO, S_DATE)
 );
 
--- レジ売上集計 (値引): read by the discount query (mFrmMT2162.6.vb)
+-- レジ売上集計 (値引): read by the discount query (mFrmMT2162.値引SQL.vb)
 CREATE TABLE URTZM (
     KAISYA   INT            NOT NULL,
     TENPO    INT            NOT NULL,
