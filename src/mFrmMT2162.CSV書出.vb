@@ -325,7 +325,7 @@ Partial Public Class mFrmMT2162
         strOutBuff = strOutBuff & "テンダー＿" & fnc名称取得(7, 7) & "＿回数,テンダー＿" & fnc名称取得(7, 7) & "＿金額,"
         strOutBuff = strOutBuff & "テンダー＿" & fnc名称取得(7, 8) & "＿回数,テンダー＿" & fnc名称取得(7, 8) & "＿金額,"
         strOutBuff = strOutBuff & "テンダー＿" & fnc名称取得(7, 9) & "＿回数,テンダー＿" & fnc名称取得(7, 9) & "＿金額,"
-        strOutBuff = strOutBuff & "テンダー＿" & fnc名称取得(7, C_得意先) & "＿回数,テンダー＿" & fnc名称取得(7, C_得意先) & "＿金額,"
+        strOutBuff = strOutBuff & "テンダー＿" & fnc名称取得(7, 10) & "＿回数,テンダー＿" & fnc名称取得(7, 10) & "＿金額,"
 
         strOutBuff = strOutBuff & "在高＿精算回数,"
         strOutBuff = strOutBuff & "在高＿現金＿金額,"
@@ -350,7 +350,7 @@ Partial Public Class mFrmMT2162
         strOutBuff = strOutBuff & "入金＿" & fnc名称取得(23, 7) & "＿回数,入金＿" & fnc名称取得(23, 7) & "＿金額,"
         strOutBuff = strOutBuff & "入金＿" & fnc名称取得(23, 8) & "＿回数,入金＿" & fnc名称取得(23, 8) & "＿金額,"
         strOutBuff = strOutBuff & "入金＿" & fnc名称取得(23, 9) & "＿回数,入金＿" & fnc名称取得(23, 9) & "＿金額,"
-        strOutBuff = strOutBuff & "入金＿" & fnc名称取得(23, C_得意先) & "＿回数,入金＿" & fnc名称取得(23, C_得意先) & "＿金額,"
+        strOutBuff = strOutBuff & "入金＿" & fnc名称取得(23, 10) & "＿回数,入金＿" & fnc名称取得(23, 10) & "＿金額,"
 
         'レジ出金項目
         strOutBuff = strOutBuff & "出金＿" & fnc名称取得(24, 1) & "＿回数,出金＿" & fnc名称取得(24, 1) & "＿金額,"
@@ -362,7 +362,7 @@ Partial Public Class mFrmMT2162
         strOutBuff = strOutBuff & "出金＿" & fnc名称取得(24, 7) & "＿回数,出金＿" & fnc名称取得(24, 7) & "＿金額,"
         strOutBuff = strOutBuff & "出金＿" & fnc名称取得(24, 8) & "＿回数,出金＿" & fnc名称取得(24, 8) & "＿金額,"
         strOutBuff = strOutBuff & "出金＿" & fnc名称取得(24, 9) & "＿回数,出金＿" & fnc名称取得(24, 9) & "＿金額,"
-        strOutBuff = strOutBuff & "出金＿" & fnc名称取得(24, C_得意先) & "＿回数,出金＿" & fnc名称取得(24, C_得意先) & "＿金額,"
+        strOutBuff = strOutBuff & "出金＿" & fnc名称取得(24, 10) & "＿回数,出金＿" & fnc名称取得(24, 10) & "＿金額,"
 
 
         strOutBuff = strOutBuff & "消費税計算＿総額課税＿税抜売上,消費税計算＿総額課税＿税金額,消費税計算＿総額課税＿税込額,"

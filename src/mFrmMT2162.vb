@@ -451,9 +451,9 @@ Partial Public Class mFrmMT2162
             .CntHP.mcntHP_NAME(8) = Format(glngIni担当者, "####0")
 
             If Len(mXml画面定義.Xmlプリンター.Trim) > 0 Then
-                ' C_担当者 is 11, so the printer name from the screen definition goes into header
-                ' slot 11. It is set only when the name is non-blank.
-                .CntHP.mcntHP_NAME(C_担当者) = mXml画面定義.Xmlプリンター
+                ' The printer name from the screen definition goes into header slot 11. It is set
+                ' only when the name is non-blank.
+                .CntHP.mcntHP_NAME(11) = mXml画面定義.Xmlプリンター
             End If
 
             .CntHP.mcntHP_Disp()

@@ -330,7 +330,7 @@ Partial Public Class mFrmMT2162
 
     End Sub
     ''' <summary>
-    ''' Returns False, after showing message C_F設定, when the range form reports an error or when
+    ''' Returns False, after showing message 17, when the range form reports an error or when
     ''' none of chk1_1, chk1_2, chk1_3 is ticked. Otherwise it returns True.
     ''' </summary>
     Private Function fnc実行条件チェック() As Boolean
@@ -341,7 +341,7 @@ Partial Public Class mFrmMT2162
 
             If .mblnERR_On = True Then
                 With gobjCommDB
-                    If .FncGET_MSG(C_F設定, C_F設定) = True Then
+                    If .FncGET_MSG(17, 17) = True Then
                         gFrmプリント範囲.CntFP.mcntFPstrMsg = .mstrMsg_1
                     End If
                 End With
@@ -355,7 +355,7 @@ Partial Public Class mFrmMT2162
 
             If .chk1_1.Checked = False And .chk1_2.Checked = False And .chk1_3.Checked = False Then
                 With gobjCommDB
-                    If .FncGET_MSG(C_F設定, C_F設定) = True Then
+                    If .FncGET_MSG(17, 17) = True Then
                         gFrmプリント範囲.CntFP.mcntFPstrMsg = .mstrMsg_1
                     End If
                 End With

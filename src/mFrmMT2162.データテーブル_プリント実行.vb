@@ -408,8 +408,7 @@ Partial Public Class mFrmMT2162
         gstrTen_7_Nm = Fnc名称取得(7, 7)
         gstrTen_8_Nm = Fnc名称取得(7, 8)
         gstrTen_9_Nm = Fnc名称取得(7, 9)
-        ' C_得意先 is 10, so this reads slot 10 in the same way as the numbered calls above it.
-        gstrTen_10_Nm = Fnc名称取得(7, C_得意先)
+        gstrTen_10_Nm = Fnc名称取得(7, 10)
 
         gstrNyk_1_Nm = Fnc名称取得(23, 1)
         gstrNyk_2_Nm = Fnc名称取得(23, 2)
@@ -420,7 +419,7 @@ Partial Public Class mFrmMT2162
         gstrNyk_7_Nm = Fnc名称取得(23, 7)
         gstrNyk_8_Nm = Fnc名称取得(23, 8)
         gstrNyk_9_Nm = Fnc名称取得(23, 9)
-        gstrNyk_10_Nm = Fnc名称取得(23, C_得意先)
+        gstrNyk_10_Nm = Fnc名称取得(23, 10)
 
         gstrSyk_1_Nm = Fnc名称取得(24, 1)
         gstrSyk_2_Nm = Fnc名称取得(24, 2)
@@ -431,7 +430,7 @@ Partial Public Class mFrmMT2162
         gstrSyk_7_Nm = Fnc名称取得(24, 7)
         gstrSyk_8_Nm = Fnc名称取得(24, 8)
         gstrSyk_9_Nm = Fnc名称取得(24, 9)
-        gstrSyk_10_Nm = Fnc名称取得(24, C_得意先)
+        gstrSyk_10_Nm = Fnc名称取得(24, 10)
 
         '1.集計処理
         Select Case gintRbnFlag2

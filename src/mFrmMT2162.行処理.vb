@@ -191,8 +191,7 @@ Partial Public Class mFrmMT2162
                 gItemData.decTen_1_Kin = CDec(dROW.Item("GDATA1"))
 
             Case 11, 12
-                ' Which of 11 and 12 takes the +1 branch is decided by comparison with C_担当者.
-                If CInt(dROW.Item("GITEMKUBN")) = C_担当者 Then
+                If CInt(dROW.Item("GITEMKUBN")) = 11 Then
                     If CDec(dROW.Item("GDATA1")) >= 0 Then
                         gItemData.decTen_2_Kai = gItemData.decTen_2_Kai + 1
                     Else
@@ -224,8 +223,7 @@ Partial Public Class mFrmMT2162
                 gItemData.decTen_3_Kin = CDec(dROW.Item("GDATA1"))
 
             Case 15, 16
-                ' Which of 15 and 16 takes the +1 branch is decided by comparison with C_レジ.
-                If CInt(dROW.Item("GITEMKUBN")) = C_レジ Then
+                If CInt(dROW.Item("GITEMKUBN")) = 15 Then
                     If CDec(dROW.Item("GDATA1")) >= 0 Then
                         gItemData.decTen_4_Kai = gItemData.decTen_4_Kai + 1
                     Else
@@ -241,8 +239,7 @@ Partial Public Class mFrmMT2162
                 gItemData.decTen_4_Kin = CDec(dROW.Item("GDATA1"))
 
             Case 17, 18
-                ' Which of 17 and 18 takes the +1 branch is decided by comparison with C_F設定.
-                If CInt(dROW.Item("GITEMKUBN")) = C_F設定 Then
+                If CInt(dROW.Item("GITEMKUBN")) = 17 Then
                     If CDec(dROW.Item("GDATA1")) >= 0 Then
                         gItemData.decTen_5_Kai = gItemData.decTen_5_Kai + 1
                     Else
