@@ -30,11 +30,11 @@ Public Class FrmMT2162_設定
         With CntFP
             .mcntFPintF_FUNC(0) = True
             'F1
-            .mcntFPintF_FUNC(1) = True
-            .mcntFPstrL_NAME(1) = "F1"
-            .mcntFPstrB_NAME(1) = "終了"
-            .mcntFPcolBColor(1) = Color.LightCoral
-            .mcntFPcolFColor(1) = Color.Black
+            .mcntFPintF_FUNC(F終了) = True
+            .mcntFPstrL_NAME(F終了) = "F1"
+            .mcntFPstrB_NAME(F終了) = "終了"
+            .mcntFPcolBColor(F終了) = Color.LightCoral
+            .mcntFPcolFColor(F終了) = Color.Black
             .mcntFPintF_FUNC(F中止) = True
             .mcntFPstrL_NAME(F中止) = "F3"
             .mcntFPstrB_NAME(F中止) = "中止"

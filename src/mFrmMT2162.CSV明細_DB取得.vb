@@ -310,7 +310,7 @@ Partial Public Class mFrmMT2162
     Private Sub subMake_Sql(ByVal intType As Integer)
 
         'SQL文の編集
-        If gudt項目Data(1).mintFlag = 1 Then
+        If gudt項目Data(C_店舗).mintFlag = 1 Then
             ' With 99999 the store range comes from the screen. Any other value fixes both bounds
             ' to that one store.
             If gintIni処理店舗 = 99999 Then

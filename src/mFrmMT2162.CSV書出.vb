@@ -376,9 +376,7 @@ Partial Public Class mFrmMT2162
         ' When gintIni取消中止 is 1, eight columns are appended. Labels come from header entry 4, and
         ' each blank label falls back to its default text.
         If gintIni取消中止 = 1 Then
-            Dim intSerialNo As Integer = 4
-
-            With gudt帳票ヘッダー項目Data(intSerialNo)
+            With gudt帳票ヘッダー項目Data(C_ヘッダー4)
                 If .mstrHeaderNm1 = "" Then
                     strOutBuff = strOutBuff & "中止(売上)_回数,"
                     strOutBuff = strOutBuff & "中止(売上)_金額,"

@@ -223,7 +223,7 @@ Partial Public Class mFrmMT2162
             ' and the data build first, and they output only when mdecRec_Cnt is above 0.
             Select Case e
 
-                Case 17 ' F9-設定
+                Case C_F設定 ' Shift+F5-設定
                     Dim frm設定 As New FrmMT2162_設定
                     frm設定.ShowDialog()
                     frm設定 = Nothing
@@ -231,7 +231,7 @@ Partial Public Class mFrmMT2162
                     ' Re-enables F1 after the settings dialog closes.
                     .CntFP.cntsubFP_Disp(1) ''----------Ｆ１キーを使用可能にする
 
-                Case 1 ' F1-終了
+                Case C_F終了 ' F1-終了
 
                     ' The person-in-charge value is copied back before the range form closes,
                     ' because it is read from that form.
@@ -239,7 +239,7 @@ Partial Public Class mFrmMT2162
                     .Close()
                     Me.Close()
 
-                Case 5 'F5-プレビュー
+                Case C_F印刷 'F5-プレビュー
                     If fnc実行条件チェック() = True Then
                         Call subプリント実行処理()
                         ' With no rows, preview shows nothing and leaves the message line as it
@@ -253,7 +253,7 @@ Partial Public Class mFrmMT2162
                         End If
                     End If
 
-                Case 6 'F6-印刷
+                Case C_F即印刷 'F6-印刷
 
                     If fnc実行条件チェック() = True Then
                         Call subプリント実行処理()
@@ -279,7 +279,7 @@ Partial Public Class mFrmMT2162
                         End If
                     End If
 
-                Case 7 'F7-PDF出力
+                Case C_FＰＤＦ 'F7-PDF出力
 
                     If fnc実行条件チェック() = True Then
                         Call subプリント実行処理()
@@ -309,7 +309,7 @@ Partial Public Class mFrmMT2162
 
                     End If
 
-                Case 8 'F8-CSV出力
+                Case C_FＣＳＶ 'F8-CSV出力
 
                     If fnc実行条件チェック() = True Then
                         Call subプリント実行処理()

@@ -80,39 +80,39 @@ Partial Public Class mFrmMT2162
 
         '店舗
         strData = Split(mXml画面定義.Xml店舗, ",")
-        Call sub各項目定義変換処理(strData, 1)
+        Call sub各項目定義変換処理(strData, C_店舗)
 
         '年月
         strData = Split(mXml画面定義.Xml年月, ",")
-        Call sub各項目定義変換処理(strData, 2)
+        Call sub各項目定義変換処理(strData, C_年月)
 
         '日付
         strData = Split(mXml画面定義.Xml日付, ",")
-        Call sub各項目定義変換処理(strData, 3)
+        Call sub各項目定義変換処理(strData, C_日付)
 
         '大分類
         strData = Split(mXml画面定義.Xml大分類, ",")
-        Call sub各項目定義変換処理(strData, 4)
+        Call sub各項目定義変換処理(strData, C_大分)
 
         '分類
         strData = Split(mXml画面定義.Xml分類, ",")
-        Call sub各項目定義変換処理(strData, 5)
+        Call sub各項目定義変換処理(strData, C_分類)
 
         '部門
         strData = Split(mXml画面定義.Xml部門, ",")
-        Call sub各項目定義変換処理(strData, 6)
+        Call sub各項目定義変換処理(strData, C_部門)
 
         '仕入先
         strData = Split(mXml画面定義.Xml仕入先, ",")
-        Call sub各項目定義変換処理(strData, 7)
+        Call sub各項目定義変換処理(strData, C_仕入先)
 
         'メーカー
         strData = Split(mXml画面定義.Xmlメーカー, ",")
-        Call sub各項目定義変換処理(strData, 8)
+        Call sub各項目定義変換処理(strData, C_メーカー)
 
         '商品
         strData = Split(mXml画面定義.Xml商品, ",")
-        Call sub各項目定義変換処理(strData, 9)
+        Call sub各項目定義変換処理(strData, C_商品)
 
         '得意先
         strData = Split(mXml画面定義.Xml得意先, ",")
@@ -124,11 +124,11 @@ Partial Public Class mFrmMT2162
 
         'クラス
         strData = Split(mXml画面定義.Xmlクラス, ",")
-        Call sub各項目定義変換処理(strData, 12)
+        Call sub各項目定義変換処理(strData, C_クラス)
 
         '委託
         strData = Split(mXml画面定義.Xml委託, ",")
-        Call sub各項目定義変換処理(strData, 13)
+        Call sub各項目定義変換処理(strData, C_委託)
 
         'レポート
         strData = Split(mXml画面定義.Xmlレポート, ",")
@@ -140,36 +140,36 @@ Partial Public Class mFrmMT2162
 
         'チェックボックス１
         strData = Split(mXml画面定義.Xmlチェック1, ",")
-        Call subチェックボックス定義変換処理(strData, 1)
+        Call subチェックボックス定義変換処理(strData, C_チェック1)
 
         'チェックボックス２
         strData = Split(mXml画面定義.Xmlチェック2, ",")
-        Call subチェックボックス定義変換処理(strData, 2)
+        Call subチェックボックス定義変換処理(strData, C_チェック2)
 
         'ラジオボックス１プリント明細
         strData = Split(mXml画面定義.Xmlラジオ1, ",")
-        Call subラジオボックス定義変換処理(strData, 1)
+        Call subラジオボックス定義変換処理(strData, C_ラジオ1)
 
         'ラジオボックス２期間指定
         strData = Split(mXml画面定義.Xmlラジオ2, ",")
-        Call subラジオボックス定義変換処理(strData, 2)
+        Call subラジオボックス定義変換処理(strData, C_ラジオ2)
 
         '帳票ヘッダー項目定義
         'ヘッダーA
         strData = Split(mXml画面定義.Xml帳票ヘッダーA, ",")
-        Call sub帳票ヘッダー項目定義変換処理(strData, 1)
+        Call sub帳票ヘッダー項目定義変換処理(strData, C_ヘッダー1)
 
         'ヘッダーB
         strData = Split(mXml画面定義.Xml帳票ヘッダーB, ",")
-        Call sub帳票ヘッダー項目定義変換処理(strData, 2)
+        Call sub帳票ヘッダー項目定義変換処理(strData, C_ヘッダー2)
 
         'ヘッダーC
         strData = Split(mXml画面定義.Xml帳票ヘッダーC, ",")
-        Call sub帳票ヘッダー項目定義変換処理(strData, 3)
+        Call sub帳票ヘッダー項目定義変換処理(strData, C_ヘッダー3)
 
         'ヘッダーD
         strData = Split(mXml画面定義.Xml帳票ヘッダーD, ",")
-        Call sub帳票ヘッダー項目定義変換処理(strData, 4)
+        Call sub帳票ヘッダー項目定義変換処理(strData, C_ヘッダー4)
 
         'プリンター指定
         gstrPrinterNm = mXml画面定義.Xmlプリンター
