@@ -520,7 +520,7 @@ Partial Public Class mFrmMT2162
                 .Fkey(i) = .CntFP.mcntFPintF_FUNC(i)
             Next
 
-            .CntFP.cntsubFP_Disp(C_F終了)
+            .CntFP.cntsubFP_Disp(1)
 
             .mblnChk_Cancel = False
 
