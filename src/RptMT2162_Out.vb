@@ -13,7 +13,6 @@ Public Class RptMT2162_Out
 
     '対象データテーブルの行位置
     Private mintI As Integer = 0
-    Private i As Integer = 1
     Private mintGyo As Integer
     Private mintDataMax As Integer
     ''' <summary>
@@ -991,10 +990,6 @@ Public Class RptMT2162_Out
                         ByVal eArgs As DataDynamics.ActiveReports.ActiveReport.FetchEventArgs) _
                         Handles MyBase.FetchData
 
-        Dim intCol As Integer
-        intCol = gdtbMain.Columns.Count
-        Dim ExcelCol As Integer = 0
-
         ' Rows are read by position, from 0 to the row count captured at construction minus 1.
         ' With an empty table the first call already sets EOF, so no detail is printed.
         If mintI > mintDitailMax - 1 Then   ''配列最大値
@@ -1445,10 +1440,8 @@ Public Class RptMT2162_Out
         ' The bookmark is built from the header labels as "(店舗：code)name\(レジ：code)name". The
         ' backslash makes the register a child node under the store in the bookmark tree.
         Detail.AddBookmark("(店舗：" & Me.lblH_TENPO_CD.Text & ")" & Me.lblH_TENPO_NM.Text & "\" & "(レジ：" & Me.lblH_REGNO_CD.Text & ")" & Me.lblH_REGNO_NM.Text)
-        Dim WKcolor As Drawing.Color
-        ' A Color that has not been assigned is Color.Empty, so this clears the detail back color
-        ' each time the detail is formatted.
-        Me.Detail.BackColor = WKcolor
+        ' Color.Empty clears the detail back color each time the detail is formatted.
+        Me.Detail.BackColor = Drawing.Color.Empty
     End Sub
 
     ''' <summary>

@@ -202,10 +202,8 @@ Partial Public Class mFrmMT2162
             strLine = strLine & dtrData("VAT_N_TAXABLE_URI").ToString & ","
             strLine = strLine & dtrData("VAT_N_TAXABLE_TAX").ToString & ","
             strLine = strLine & dtrData("VAT_N_TAXABLE_URIS").ToString & ","
-            ' Assigning Nothing to a Decimal gives 0.
-            Dim decURI As Decimal = Nothing
             ' Taxable plus non-taxable sales is the numerator for both averages below.
-            decURI = CDec(dtrData("VAT_T_TAXABLE_URI")) + CDec(dtrData("VAT_N_TAXABLE_URI"))
+            Dim decURI As Decimal = CDec(dtrData("VAT_T_TAXABLE_URI")) + CDec(dtrData("VAT_N_TAXABLE_URI"))
             strLine = strLine & decURI.ToString & ","
 
             strLine = strLine & dtrData("PDC_KOSU").ToString & ","
@@ -268,10 +266,10 @@ Partial Public Class mFrmMT2162
     Public Sub subDBﾃﾞｰﾀ取得(ByVal intType As Integer)
 
         Dim dtb取得ﾃﾞｰﾀ As DataTable
-        Dim mstrSort As String
+        Dim strSort As String
         Dim dtrData As DataRowView
         ' The view is sorted by the query columns GTENPO and GREGNO.
-        mstrSort = "GTENPO , GREGNO "
+        strSort = "GTENPO , GREGNO "
 
         ' A new table is made on each call, so no rows from an earlier run remain.
         mdtb取得ﾃﾞｰﾀ = New DataTable
@@ -290,7 +288,7 @@ Partial Public Class mFrmMT2162
         ' Clone copies only the schema. Rows are imported in view order, because sorting the view
         ' does not reorder the table itself.
         dtb取得ﾃﾞｰﾀ = mdtb取得ﾃﾞｰﾀ.Clone
-        dv.Sort = mstrSort
+        dv.Sort = strSort
 
         For Each dtrData In dv
             dtb取得ﾃﾞｰﾀ.ImportRow(dtrData.Row)

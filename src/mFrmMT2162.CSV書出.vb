@@ -34,7 +34,6 @@ Partial Public Class mFrmMT2162
 		' with a (MAIN, SUB) pair. They are added to the shared table, so this routine must run
 		' only once, because adding a column whose name already exists throws.
 		Dim Key(1) As DataColumn
-		Dim strNM As String = ""
 
 		'ｷｰをｾｯﾄ
 		Key(0) = gdtbSname.Columns.Add("MAIN", Type.GetType("System.Int32"))
@@ -152,7 +151,6 @@ Partial Public Class mFrmMT2162
 	'========================================================================================
     Private Sub subＣＳＶ書出処理() '④
 
-        Dim strFilename As String
         Dim intStatus As Integer
 
         With gobjCommDB
@@ -175,11 +173,10 @@ Partial Public Class mFrmMT2162
         gobjCommDB.mstrCSV_Write_Name = Replace(Replace(gHeaderTitle, "　", ""), " ", "") & "_" & gstrPGMID & ".csv"
 
         gobjCommDB.mstrCSV_Write_Filter = "CSVファイル(*.csv)|*.CSV"
-        gobjCommDB.mstrCSV_Write_Filter_Chk = "." & "CSV"
+        gobjCommDB.mstrCSV_Write_Filter_Chk = ".CSV"
 
         gobjCommDB.pfcCSV_Write_Main()
 
-        strFilename = gobjCommDB.mstrCSV_Write_File_Name
         intStatus = gobjCommDB.mintCSV_Write_Status
 
         ' Only status 0 goes on to write. Statuses 1 and 2 and every other value each just show a

@@ -546,7 +546,6 @@ Partial Public Class mFrmMT2162
         gobjCommDB.mstrCSV_Write_Filter_Chk = ".PDF"
         gobjCommDB.pfcCSV_Write_Main()
 
-        Dim strFileName As String = gobjCommDB.mstrCSV_Write_File_Name
         subPDFFile_Out = gobjCommDB.mintCSV_Write_Status
         Select Case subPDFFile_Out
             Case 0 '正常終了

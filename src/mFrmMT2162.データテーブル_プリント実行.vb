@@ -473,7 +473,7 @@ Partial Public Class mFrmMT2162
 
         ' Rows are imported in the view's order, so dtbWork ends up sorted by store and register.
         For Each drvDataRowView In dvDataView
-            Call dtbWork.ImportRow(CType(drvDataRowView, System.Data.DataRowView).Row)
+            Call dtbWork.ImportRow(drvDataRowView.Row)
         Next
 
         ' The old table is emptied before gdtbMain is pointed at the sorted copy, so anything
@@ -499,10 +499,10 @@ Partial Public Class mFrmMT2162
 
             ' Focus goes to the store From box when it is enabled. Otherwise it goes to the date
             ' From box.
-            If CType(gFrmプリント範囲.txt店舗From, System.Windows.Forms.TextBox).Enabled = True Then
-                CType(gFrmプリント範囲.txt店舗From, System.Windows.Forms.TextBox).Focus()
+            If gFrmプリント範囲.txt店舗From.Enabled = True Then
+                gFrmプリント範囲.txt店舗From.Focus()
             Else
-                CType(gFrmプリント範囲.txt日付From, System.Windows.Forms.TextBox).Focus()
+                gFrmプリント範囲.txt日付From.Focus()
             End If
 
             With gFrmプリント範囲
