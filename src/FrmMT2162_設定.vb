@@ -15,7 +15,7 @@ Public Class FrmMT2162_設定
     ''' Sets up the header and function key panel before asking for the password, so the dialog
     ''' opens over a fully drawn form.
     ''' </summary>
-    Private Sub FrmMT2401_設定_Shown(sender As Object, e As EventArgs) Handles Me.Shown
+    Private Sub FrmMT2162_設定_Shown(sender As Object, e As EventArgs) Handles Me.Shown
 
         Dim P1 As Integer
 
@@ -58,7 +58,7 @@ Public Class FrmMT2162_設定
 
     End Sub
 
-    Private Sub FrmMT2401_設定_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
+    Private Sub FrmMT2162_設定_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
 
         ' F1 to F12 have key codes 112 to 123, so subtracting 111 gives the function number 1 to
         ' 12.

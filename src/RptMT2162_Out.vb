@@ -986,7 +986,7 @@ Public Class RptMT2162_Out
     ''' This is called once per detail row until it sets EOF. Each call reads the row at mintI,
     ''' fills every field as text and advances mintI.
     ''' </summary>
-    Private Sub RptMT2162_Out2_FetchData(ByVal sender As Object, _
+    Private Sub RptMT2162_Out_FetchData(ByVal sender As Object, _
                         ByVal eArgs As DataDynamics.ActiveReports.ActiveReport.FetchEventArgs) _
                         Handles MyBase.FetchData
 

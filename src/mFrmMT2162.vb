@@ -406,7 +406,7 @@ Partial Public Class mFrmMT2162
 
     End Sub
 
-    Private Sub FrmMT2162_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
+    Private Sub mFrmMT2162_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
         Dim i As Integer
 
         With gFrmプリント範囲

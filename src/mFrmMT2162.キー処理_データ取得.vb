@@ -193,7 +193,7 @@ Partial Public Class mFrmMT2162
     Private Sub gFrmプリント範囲_Out(ByVal e As Integer)
 
         Dim frmRptPRINT As New mFrmRptPrint
-        Dim intRetsu As Integer
+        Dim intStatus As Integer
 
         With gFrmプリント範囲
             ' The progress bar and the message line are cleared before every key action.
@@ -292,10 +292,10 @@ Partial Public Class mFrmMT2162
                             gFrmプリント範囲.CntFP.cntsubFP_Disp(5) '<<MSG>>
                             ' The PDF form is opened only when the save step returns status 0.
                             ' Cancel, a bad path or an error leave only the message that
-                            ' subPDFFile_Out set.
-                            intRetsu = subPDFFile_Out()
+                            ' fncPDFFile_Out set.
+                            intStatus = fncPDFFile_Out()
 
-                            If intRetsu = 0 Then
+                            If intStatus = 0 Then
                                 gintPrintType = 3
                                 frmRptPRINT.ShowDialog()
                                 frmRptPRINT = Nothing
@@ -535,7 +535,7 @@ Partial Public Class mFrmMT2162
     ''' Returns the save status: 0 saved, 1 cancelled, 2 path does not exist, anything else an
     ''' error. Each status shows its own message.
     ''' </summary>
-    Private Function subPDFFile_Out() As Integer
+    Private Function fncPDFFile_Out() As Integer
 
         '(1)初期処理
         gobjCommDB.mstrCSV_Write_Title = Replace(Replace(gHeaderTitle, "　", ""), " ", "") & "ＰＤＦ書出し"
@@ -546,8 +546,8 @@ Partial Public Class mFrmMT2162
         gobjCommDB.mstrCSV_Write_Filter_Chk = ".PDF"
         gobjCommDB.pfcCSV_Write_Main()
 
-        subPDFFile_Out = gobjCommDB.mintCSV_Write_Status
-        Select Case subPDFFile_Out
+        fncPDFFile_Out = gobjCommDB.mintCSV_Write_Status
+        Select Case fncPDFFile_Out
             Case 0 '正常終了
                 '画面へのメッセージ　　
 

@@ -6,17 +6,17 @@ Partial Public Class mFrmMT2162
 
 
     ''' <summary>
-    ''' Adds the figures held in ModMT2162_Main.gItemData into rowFind. intTYpe picks which column
+    ''' Adds the figures held in ModMT2162_Main.gItemData into rowFind. intType picks which column
     ''' group is added to. A value matching no Case adds nothing in the Select, but the discount
     ''' copy and URI_J_URI_KIN below still run. Every column read here must hold a value CDec can
     ''' convert, so a DBNull in any of them throws InvalidCastException.
     ''' </summary>
-    Private Sub subMain_Update(ByVal intTYpe As Integer, ByVal rowFind As DataRow)
+    Private Sub subMain_Update(ByVal intType As Integer, ByVal rowFind As DataRow)
 
         ' The figures are read from the shared gItemData record, so it must already hold the
         ' current record's values before this call.
         With ModMT2162_Main.gItemData
-            Select Case intTYpe
+            Select Case intType
                 Case 1
                     rowFind("URI_TOTAL_URI_KAI") = CDec(rowFind("URI_TOTAL_URI_KAI")) + .decUri_Total_Uri_Kai
                     rowFind("URI_TOTAL_URI_KIN") = CDec(rowFind("URI_TOTAL_URI_KIN")) + .decUri_Total_Uri_Kin
@@ -191,7 +191,7 @@ Partial Public Class mFrmMT2162
                     rowFind("ZAI_30_KIN") = CDec(rowFind("ZAI_30_KIN")) + .decZai_30_Kin
             End Select
             ' The discount totals are assigned, not added. This happens only on the first call,
-            ' whatever intTYpe is, so they hold gItemData's values at that moment. Later calls
+            ' whatever intType is, so they hold gItemData's values at that moment. Later calls
             ' leave them unchanged, even when they pass a different rowFind.
             If mintInitFlag_Sub = 0 Then
                 rowFind("URI_NEBIK_1_KAI") = .decUri_Nebik_1_Kai
@@ -208,7 +208,7 @@ Partial Public Class mFrmMT2162
                 ' copied above.
                 mintInitFlag_Sub = 1
             End If
-            ' Added on every call, whatever intTYpe is, and after the Select. Calling the method
+            ' Added on every call, whatever intType is, and after the Select. Calling the method
             ' once per type code for the same record therefore adds decUri_J_Uri_Kin that many
             ' times.
             rowFind("URI_J_URI_KIN") = CDec(rowFind("URI_J_URI_KIN")) + .decUri_J_Uri_Kin

@@ -10,10 +10,10 @@ Partial Public Class mFrmMT2162
 #Region "レコード追加"
     '********************************************************************
     '*　処理内容　：　調整処理用テーブルへレコード追加
-    '*　引数　　　：　（I) intTYpe　：　ＮＢの場合０／ＢＯの場合１
+    '*　引数　　　：　（I) intType　：　ＮＢの場合０／ＢＯの場合１
     '*　戻り値　　：　なし
     '********************************************************************
-    Private Sub subMain_Insert(ByVal intTYpe As Integer)
+    Private Sub subMain_Insert(ByVal intType As Integer)
 
         ' NewRow takes gdtbMain's columns but stays detached, so nothing below changes the table
         ' until Rows.Add.
@@ -132,7 +132,7 @@ Partial Public Class mFrmMT2162
         dr("ZAI_30_KIN") = 0
 
         '合計種別を更新する。
-        Call subMain_Update(intTYpe, dr)
+        Call subMain_Update(intType, dr)
         ' The row is added only after subMain_Update has set the total type, so it enters gdtbMain
         ' complete and in the Added state; Rows.Add raises an exception if the row breaks a
         ' constraint defined on the table.

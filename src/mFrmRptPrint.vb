@@ -15,7 +15,7 @@ Public Class mFrmRptPrint
 
     Public Delegate Sub CreatereportDelegate()
 
-    Private Sub mFrmRptPrint_get_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub mFrmRptPrint_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
         Dim objthread1 As System.Threading.Thread
         Dim rpt As RptMT2162_Out
@@ -149,7 +149,7 @@ Public Class mFrmRptPrint
 
     End Sub
 
-    Private Sub rptmFrmRptPrint_Shown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Shown
+    Private Sub mFrmRptPrint_Shown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Shown
 
         Dim myTool As DataDynamics.ActiveReports.Toolbar.Button
 
@@ -204,7 +204,7 @@ Public Class mFrmRptPrint
         End If
     End Sub
 
-    Private Sub virPrtViewer_ToolClick(ByVal sender As System.Object, ByVal e As DataDynamics.ActiveReports.Toolbar.ToolClickEventArgs) Handles Viewer1.ToolClick
+    Private Sub Viewer1_ToolClick(ByVal sender As System.Object, ByVal e As DataDynamics.ActiveReports.Toolbar.ToolClickEventArgs) Handles Viewer1.ToolClick
 
         If e.Tool.Id = 333 Then
             subPRINT_Go()
