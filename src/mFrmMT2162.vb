@@ -513,7 +513,7 @@ Partial Public Class mFrmMT2162
             .CntFP.mcntFPcolFColor(C_F設定) = Color.Black
 
 
-            ' Copies the 24 display flags into Fkey first. The lines after 510 then force keys 1,
+            ' Copies the 24 display flags into Fkey first. The lines below then force keys 1,
             ' 3, 5-8, 13 and 17 on, including F3, F13 and F17, which are marked unused for
             ' display.
             For i = 1 To 24
