@@ -301,9 +301,7 @@ Partial Public Class mFrmMT2162
                                 frmRptPRINT = Nothing
                             End If
                         Else
-                            With gobjCommDB
-                                gFrmプリント範囲.CntFP.mcntFPstrMsg = ""
-                            End With
+                            gFrmプリント範囲.CntFP.mcntFPstrMsg = ""
                             .CntFP.cntsubFP_Disp(5) '<<MSG>>
                         End If
 
